@@ -39,12 +39,12 @@ Public Class ucPITests
 
     <Fact>
     Public Sub LoadsWebDataAndSkipsARepeatedValue()
-        Dim oPlugin As New ucPI
-        oPlugin.WebData = "<WebData><AgeConfirmationRequired> True </AgeConfirmationRequired></WebData>"
+        Dim oPlugin As New ucPI, sAgeOnly As String = "<WebData><AgeConfirmationRequired> True </AgeConfirmationRequired></WebData>"
+        oPlugin.WebData = sAgeOnly
         Assert.True(AgeBox(oPlugin).Checked)
         Assert.False(ExcludeBox(oPlugin).Checked)
         AgeBox(oPlugin).Checked = False
-        oPlugin.WebData = "<WebData><AgeConfirmationRequired> True </AgeConfirmationRequired></WebData>"
+        oPlugin.WebData = sAgeOnly
         Assert.False(AgeBox(oPlugin).Checked)
     End Sub
 
