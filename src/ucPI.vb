@@ -24,19 +24,16 @@ Public Class ucPI
             ' "<WebData></WebData>", and the setter reads the missing elements back as False, so a
             ' round trip keeps the state.
             Dim xElementWebData As New XElement("WebData", "")
-            Dim xChild As XElement
 
             With chkAgeConfirmationRequired
                 If .Checked Then
-                    xChild = New XElement("AgeConfirmationRequired", "True")
-                    xElementWebData.Add(xChild)
+                    xElementWebData.Add(New XElement("AgeConfirmationRequired", "True"))
                 End If
             End With
 
             With chkExcludeFromDeliveryTotal
                 If .Checked Then
-                    xChild = New XElement("ExcludeFromDeliveryTotal", "True")
-                    xElementWebData.Add(xChild)
+                    xElementWebData.Add(New XElement("ExcludeFromDeliveryTotal", "True"))
                 End If
             End With
 
